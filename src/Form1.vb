@@ -406,7 +406,7 @@ Public Class Form1
                 Ninsyou3()
                 isStart = True
                 ' 読み込みURL
-                readerUrl = userList(0).Trim
+                readerUrl = userList(currentIndex).Trim
                 ' URL表示
                 DoUrl(readerUrl)
             Else
