@@ -98,7 +98,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J4_RunTitlesWindowAndNavigates()
+    Public Sub J4_RunTitlesWindowAndSwitchesButtons()
         Dim f = StartForm1(GOOD_URL & vbCrLf & GOOD_URL & "b")
         Assert.Empty(Dialogs(AddressOf f.Button1.PerformClick))
         Assert.Equal("ShowHtmlTool [ 1/2 ]", f.Text)
