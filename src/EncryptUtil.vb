@@ -6,17 +6,18 @@ Class EncryptUtil
         '文字列をバイト型配列に変換
         Dim strBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(str)
 
-        'DESCryptoServiceProviderオブジェクトの作成
-        Dim des As New DESCryptoServiceProvider()
-        '共有鍵を設定する
-        Dim keyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(key)
-        des.Key = ResizeBytesArray(keyBytes, des.Key.Length)
-        '初期化ベクタを指定する
-        des.IV = ResizeBytesArray(keyBytes, des.IV.Length)
+        'Aesオブジェクトの作成（初期化ベクタは毎回乱数で作られる）
+        Dim cipher As Aes = Aes.Create()
+        '共有鍵を、乱数のソルトを付けてキーから導出する
+        Dim salt(15) As Byte
+        RandomNumberGenerator.Create().GetBytes(salt)
+        cipher.Key = New Rfc2898DeriveBytes(key, salt, 100000, HashAlgorithmName.SHA256).GetBytes(cipher.Key.Length)
 
-        '暗号化する
+        '暗号化する（ソルトと初期化ベクタを先頭に置く）
         Dim encStream As New MemoryStream()
-        Dim desdencrypt As ICryptoTransform = des.CreateEncryptor()
+        encStream.Write(salt, 0, salt.Length)
+        encStream.Write(cipher.IV, 0, cipher.IV.Length)
+        Dim desdencrypt As ICryptoTransform = cipher.CreateEncryptor()
         Dim encrypStream As New CryptoStream(encStream, desdencrypt, _
             CryptoStreamMode.Write)
         encrypStream.Write(strBytes, 0, strBytes.Length)
@@ -36,18 +37,18 @@ Class EncryptUtil
         '暗号化されたデータをバイト型配列に戻す
         Try
             Dim encryptStrBytes As Byte()
-            ''DESCryptoServiceProviderオブジェクトの作成
-            Dim des As New DESCryptoServiceProvider()
-            ''共有鍵を設定する
-            '共有鍵をバイト型配列にする
-            Dim keyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(key)
-            des.Key = ResizeBytesArray(keyBytes, des.Key.Length)
-            ''初期化ベクタを指定する
-            des.IV = ResizeBytesArray(keyBytes, des.IV.Length)
+            ''Aesオブジェクトの作成
+            Dim cipher As Aes = Aes.Create()
             '復号する
             encryptStrBytes = Convert.FromBase64String(str)
             Dim decStream As New MemoryStream(encryptStrBytes)
-            Dim desdencrypt As ICryptoTransform = des.CreateDecryptor()
+            '先頭のソルトと初期化ベクタを読み、共有鍵を導出する
+            Dim salt(15) As Byte, iv(cipher.IV.Length - 1) As Byte
+            decStream.Read(salt, 0, salt.Length)
+            decStream.Read(iv, 0, iv.Length)
+            cipher.Key = New Rfc2898DeriveBytes(key, salt, 100000, HashAlgorithmName.SHA256).GetBytes(cipher.Key.Length)
+            cipher.IV = iv
+            Dim desdencrypt As ICryptoTransform = cipher.CreateDecryptor()
             Dim decryptStream As New CryptoStream(decStream, desdencrypt, CryptoStreamMode.Read)
             Dim decryptStr As String
             Dim sr As New StreamReader(decryptStream, System.Text.Encoding.UTF8)
@@ -58,7 +59,7 @@ Class EncryptUtil
             decStream.Close()
             Return decryptStr
         Catch
-            Return CStr(False)
+            Return Nothing
         End Try
     End Function
 

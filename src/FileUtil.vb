@@ -13,6 +13,7 @@ Class FileUtil
         For Each dir As String In dirs
             Try
                 DeleteFile(dir)
+                System.IO.Directory.Delete(dir)
             Catch ex As Exception
             End Try
         Next
