@@ -1,3 +1,6 @@
+' Windows Forms は並行して動かすと画面を開けないことがあるので、テストは一つずつ動かす
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Form1 の各ジョブを、プログラムと同じく既定のインスタンスとボタンから動かすテスト
 ''' </summary>
@@ -166,10 +169,9 @@ Public Class Form1Tests
         Assert.True(launch(Function() config().Contains("</configuration>")))
         IO.File.WriteAllText(userConfig(), config().Replace("</ShowHtmlTool.My.MySettings>",
             "<setting name=""targetUrl"" serializeAs=""String""><value>not a uri</value></setting></ShowHtmlTool.My.MySettings>"))
-        ' 2回目はボタンを押さずに処理が始まり、その行の例外が記録される
+        ' 2回目はボタンを押さずに処理が始まり、その行の例外が記録される。書き終わるまで待ってから止める
         Dim log = IO.Path.Combine(dir, "debug.txt")
-        Assert.True(launch(Function() IO.File.Exists(log)))
-        Assert.Contains("UriFormatException", IO.File.ReadAllText(log))
+        Assert.True(launch(Function() IO.File.Exists(log) AndAlso IO.File.ReadAllText(log).Contains("UriFormatException")))
     End Sub
 
     <Fact>
