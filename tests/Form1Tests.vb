@@ -48,7 +48,7 @@ Public Class Form1Tests
     End Function
 
     <Fact>
-    Public Sub J1_StartShowsTitleButtonsAndClearsLaunchCounter()
+    Public Sub StartShowsTitleButtonsAndClearsLaunchCounter()
         MySettings.Default.KKType = "x"
         Dim f = StartForm1("")
         Assert.Equal("ShowHtmlTool", f.Text)
@@ -62,7 +62,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J2_SettingsScreenStoresUrlsWithCrLfAndCancelKeepsThem()
+    Public Sub SettingsScreenStoresUrlsWithCrLfAndCancelKeepsThem()
         Dim f = StartForm1("")
         Dim shown As String() = Nothing
         Dialogs(AddressOf f.Button3.PerformClick, Sub(d)
@@ -83,7 +83,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_HelpShowsManualAndThenNewText()
+    Public Sub HelpShowsManualAndThenNewText()
         Dim f = StartForm1("")
         Dim texts As New List(Of String)
         Dim read As Action(Of Form) = Sub(d)
@@ -101,7 +101,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J4_RunTitlesWindowAndSwitchesButtons()
+    Public Sub RunTitlesWindowAndSwitchesButtons()
         Dim f = StartForm1(GOOD_URL & vbCrLf & GOOD_URL & "b")
         Assert.Empty(Dialogs(AddressOf f.Button1.PerformClick))
         Assert.Equal("ShowHtmlTool [ 1/2 ]", f.Text)
@@ -110,7 +110,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J4_ErrorPaths()
+    Public Sub RunErrorPaths()
         ' URL がない
         Dim f = StartForm1(" ")
         Assert.Equal({"URLが入力されていません。設定画面からURLを入力してください。"}, Dialogs(AddressOf f.Button1.PerformClick))
@@ -129,7 +129,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J5_StopResetsButtons()
+    Public Sub StopResetsButtons()
         Dim f = StartForm1(GOOD_URL)
         f.Button1.PerformClick()
         f.Button2.PerformClick()
@@ -138,7 +138,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J6_SlashAStartsProcessingAtLaunch()
+    Public Sub SlashAStartsProcessingAtLaunch()
         ' /a の起動はプロセスで行う。設定は一時フォルダに分け、DebugMode の記録で処理が始まったことを見る
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(dir)
@@ -175,16 +175,16 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub J7_ClosingSavesSettings()
+    Public Sub ClosingSavesSettings()
         Dim f = StartForm1("")
-        MySettings.Default.targetUrl = GOOD_URL & "j7"
+        MySettings.Default.targetUrl = GOOD_URL & "saved"
         f.Close()
         MySettings.Default.Reload()
-        Assert.Equal(GOOD_URL & "j7", MySettings.Default.targetUrl)
+        Assert.Equal(GOOD_URL & "saved", MySettings.Default.targetUrl)
     End Sub
 
     <Fact>
-    Public Sub J8_DebugModeLogsException()
+    Public Sub DebugModeLogsException()
         Dim f = StartForm1("not a uri")
         IO.File.Delete("debug.txt")
         MySettings.Default("DebugMode") = True
