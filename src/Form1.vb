@@ -65,10 +65,9 @@ Public Class Form1
     ''' <remarks></remarks>
     Private Sub ReadUserInfo()
         Try
-            Dim str As String = My.Settings.targetUrl
             ' Only CRLF separates entries, and blank lines are dropped, so maxCount counts only
             ' non-empty lines.
-            userList = str.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            userList = My.Settings.targetUrl.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
             maxCount = userList.GetLongLength(0)
         Catch ex As Exception
             MessageBox.Show("IDList.txt が見つからないか、読み込みに失敗しました。")
