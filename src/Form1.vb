@@ -26,7 +26,7 @@ Public Class Form1
     Private ReadOnly TEXT_ENCODING As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift-JIS")
     Private maxCount As Long = 0
     Private currentIndex As Long = -1
-    Private userList() As String
+    Private urlList() As String
     Private mailList() As String
     Private readerUrl As String = ""
     Private pastId As String = ""
@@ -63,12 +63,12 @@ Public Class Form1
     ''' URL一覧設定
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub ReadUserInfo()
+    Private Sub ReadUrlList()
         Try
             ' Only CRLF separates entries, and blank lines are dropped, so maxCount counts only
             ' non-empty lines.
-            userList = My.Settings.targetUrl.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-            maxCount = userList.GetLongLength(0)
+            urlList = My.Settings.targetUrl.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            maxCount = urlList.GetLongLength(0)
         Catch ex As Exception
             MessageBox.Show("IDList.txt が見つからないか、読み込みに失敗しました。")
         End Try
@@ -368,7 +368,7 @@ Public Class Form1
 
     Private Sub DoProcess()
         ' URLリスト読み込み
-        ReadUserInfo()
+        ReadUrlList()
         DoNext2()
     End Sub
 
@@ -398,14 +398,14 @@ Public Class Form1
             If String.IsNullOrEmpty(My.Settings.targetUrl.Trim) Then
                 MessageBox.Show("URLが入力されていません。設定画面からURLを入力してください。")
                 Me.OnOff(False)
-            ElseIf userList.Length > currentIndex Then
+            ElseIf urlList.Length > currentIndex Then
                 ' Shows a one-based position. For example, index 0 of 3 entries gives "[ 1/3 ]".
                 Me.Text = System.String.Format(ME_TEXT, currentIndex + 1, maxCount)
                 ' 試用版であれば待機
                 Ninsyou3()
                 isStart = True
                 ' 読み込みURL
-                readerUrl = userList(currentIndex).Trim
+                readerUrl = urlList(currentIndex).Trim
                 ' URL表示
                 DoUrl(readerUrl)
             Else

@@ -15,7 +15,7 @@ Public Class Form2
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Try
-            ' ReadUserInfo は CRLF で分けるので、テキストボックスの改行にかかわらず CRLF でつなぐ
+            ' ReadUrlList は CRLF で分けるので、テキストボックスの改行にかかわらず CRLF でつなぐ
             My.Settings.targetUrl = String.Join(vbCrLf, TextBox1.Lines)
             My.Settings.Save()
             Me.Close()
